@@ -123,7 +123,7 @@ Public Class Main_Frm
             File.Create(FolderTemp & "\" & NameFihUpdtSave)
         End Try
     End Sub
-    Private Sub UpdateVerifClik()
+    Private Sub UpdateVerifClik() Handles Me.DoubleClick
         If File.Exists(FolderTemp & "\" & NameFihUpdtSave) = True Then
             Kill(FolderTemp & "\" & NameFihUpdtSave)
         End If
