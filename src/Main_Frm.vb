@@ -18,6 +18,10 @@ Public Class Main_Frm
         If run Is "" Then
             End
         End If
+        If Not Directory.Exists(run) Then
+            MsgBox("Dossier introuvable : " & run, vbExclamation)
+            End
+        End If
         ' The designer gives each panel its color; all start black here until the first event
         ' arrives.
         Changed_Lbl.BackColor = Color.Black
@@ -53,6 +57,8 @@ Public Class Main_Frm
         ' Watch for Error event
         AddHandler fsWatcher.Error, AddressOf OnError
         fsWatcher.IncludeSubdirectories = True
+        ' Raise the events on the form's thread, which alone may change the panels
+        fsWatcher.SynchronizingObject = Me
         ' Start watching
         fsWatcher.EnableRaisingEvents = True
     End Sub
@@ -95,6 +101,7 @@ Public Class Main_Frm
             Dim RegKeyName As Microsoft.Win32.RegistryKey
             RegKeyName = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\" & NameSoft)
             RegKeyName.SetValue("VerifUpdate", VersionUpdt, Microsoft.Win32.RegistryValueKind.String)
+            RegKeyName.Close()
         Catch ex As Exception
         End Try
     End Sub
@@ -107,10 +114,11 @@ Public Class Main_Frm
             My.Computer.Network.DownloadFile(AdressFihUpdt, FolderTemp & "\" & NameFihUpdtSave)
             Dim fileReader As StreamReader
             fileReader = New StreamReader(FolderTemp & "\" & NameFihUpdtSave, System.Text.Encoding.Default)
-            ' The downloaded text is converted to Integer on assignment; text that is not a whole
-            ' number throws and ends in the Catch below.
-            VerifUpdateWeb = fileReader.ReadToEnd
+            Dim VerifUpdateText As String = fileReader.ReadToEnd
             fileReader.Close()
+            ' The downloaded text is converted to Integer on assignment, once the file is closed;
+            ' text that is not a whole number throws and ends in the Catch below.
+            VerifUpdateWeb = VerifUpdateText
             Dim VerifUpdateSave As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\" & NameSoft, "VerifUpdate", Nothing)
             ' The stored value is the one CreaUpdate has just written from VersionUpdt, so any
             ' server number other than that one announces an update.
@@ -120,7 +128,7 @@ Public Class Main_Frm
             End If
         Catch ex As Exception
             ' Leaves an empty file in temp; the next check deletes it before downloading.
-            File.Create(FolderTemp & "\" & NameFihUpdtSave)
+            File.Create(FolderTemp & "\" & NameFihUpdtSave).Close()
         End Try
     End Sub
     Private Sub UpdateVerifClik() Handles Me.DoubleClick
@@ -131,8 +139,9 @@ Public Class Main_Frm
             My.Computer.Network.DownloadFile(AdressFihUpdt, FolderTemp & "\" & NameFihUpdtSave)
             Dim fileReader As StreamReader
             fileReader = New StreamReader(FolderTemp & "\" & NameFihUpdtSave, System.Text.Encoding.Default)
-            VerifUpdateWeb = fileReader.ReadToEnd
+            Dim VerifUpdateText As String = fileReader.ReadToEnd
             fileReader.Close()
+            VerifUpdateWeb = VerifUpdateText
             Dim VerifUpdateSave As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\" & NameSoft, "VerifUpdate", Nothing)
             If VerifUpdateWeb = VerifUpdateSave Then
                 MsgBox("Aucune mise à jour disponible", vbInformation)
@@ -140,7 +149,7 @@ Public Class Main_Frm
                 AnnonceUpdate()
             End If
         Catch ex As Exception
-            File.Create(FolderTemp & "\" & NameFihUpdtSave)
+            File.Create(FolderTemp & "\" & NameFihUpdtSave).Close()
         End Try
     End Sub
     Private Sub AnnonceUpdate()

@@ -15,6 +15,7 @@ Public Class MainFrmTests
     Private Shared Sub Attendre(form As Main_Frm, attendu As String)
         Dim limite As Date = Date.Now.AddSeconds(10)
         Do While Panneaux(form) <> attendu AndAlso Date.Now < limite
+            System.Windows.Forms.Application.DoEvents()
             Threading.Thread.Sleep(50)
         Loop
         Assert.Equal(attendu, Panneaux(form))
@@ -40,6 +41,10 @@ Public Class MainFrmTests
         Dim dossier As String = NouveauDossier()
         Dim fichier As String = Path.Combine(Directory.CreateDirectory(Path.Combine(dossier, "sous")).FullName, "a.txt")
         Dim form As New Main_Frm()
+        ' The test's thread is the form's: the panels must change on it alone.
+        Dim poignee As IntPtr = form.Handle
+        Dim autreFil As Boolean
+        AddHandler form.Controls("Changed_Lbl").BackColorChanged, Sub() autreFil = autreFil OrElse form.InvokeRequired
         form.Watch(dossier)
         File.Create(fichier).Close()
         Attendre(form, "Black,Lime,Black,Black")
@@ -50,12 +55,14 @@ Public Class MainFrmTests
         Attendre(form, "Black,Black,Yellow,Black")
         File.Delete(fichier & ".bak")
         Attendre(form, "Black,Black,Black,Red")
+        Assert.False(autreFil, "a panel changed from the watcher's thread")
     End Sub
 
     <Fact>
-    Public Sub UpdateVerif_SameNumberOnServer_KeepsTheFileAndAsksNothing()
+    Public Sub UpdateVerif_SameNumberOrNoNumberOnServer_AsksNothing()
         Dim serveur As String = NouveauDossier()
-        File.WriteAllText(Path.Combine(Directory.CreateDirectory(Path.Combine(serveur, "2013")).FullName, "updatSurveyColor.ini"), "0")
+        Dim surServeur As String = Path.Combine(Directory.CreateDirectory(Path.Combine(serveur, "2013")).FullName, "updatSurveyColor.ini")
+        File.WriteAllText(surServeur, "0")
         Dim stub As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UpdateServer.exe")
         Using processus As Process = Process.Start("mono", """" & stub & """ """ & serveur & """ 8631")
             Try
@@ -72,6 +79,9 @@ Public Class MainFrmTests
                 Dim fichier As String = VerifierAuDemarrage()
                 Assert.Equal("0", Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\SurveyColor", "VerifUpdate", Nothing))
                 Assert.Equal("0", File.ReadAllText(fichier))
+                ' Text that is not a number fails the check quietly, as no server does.
+                File.WriteAllText(surServeur, "abc")
+                Assert.Equal(0L, New FileInfo(VerifierAuDemarrage()).Length)
             Finally
                 processus.Kill()
             End Try
