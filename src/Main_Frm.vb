@@ -13,13 +13,13 @@ Public Class Main_Frm
         ' against.
         CreaUpdate()
         UpdateVerif()
-        Dim run As Object
-        run = InputBox("Direction à surveiller", "SurveyColor", "c:\")
-        If run Is "" Then
+        Dim FolderToWatch As Object
+        FolderToWatch = InputBox("Direction à surveiller", "SurveyColor", "c:\")
+        If FolderToWatch Is "" Then
             End
         End If
-        If Not Directory.Exists(run) Then
-            MsgBox("Dossier introuvable : " & run, vbExclamation)
+        If Not Directory.Exists(FolderToWatch) Then
+            MsgBox("Dossier introuvable : " & FolderToWatch, vbExclamation)
             End
         End If
         ' The designer gives each panel its color; all start black here until the first event
@@ -28,7 +28,7 @@ Public Class Main_Frm
         Created_Lbl.BackColor = Color.Black
         Renamed_Lbl.BackColor = Color.Black
         Deleted_Lbl.BackColor = Color.Black
-        Watch(run)
+        Watch(FolderToWatch)
     End Sub
     Private Sub Main_Frm_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
         ' Stores the negated grab point so MouseMove keeps it under the cursor: a press at (40,10)
@@ -98,10 +98,10 @@ Public Class Main_Frm
     End Sub
     Private Sub CreaUpdate()
         Try
-            Dim RegKeyName As Microsoft.Win32.RegistryKey
-            RegKeyName = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\" & NameSoft)
-            RegKeyName.SetValue("VerifUpdate", VersionUpdt, Microsoft.Win32.RegistryValueKind.String)
-            RegKeyName.Close()
+            Dim RegKey As Microsoft.Win32.RegistryKey
+            RegKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\" & NameSoft)
+            RegKey.SetValue("VerifUpdate", VersionUpdt, Microsoft.Win32.RegistryValueKind.String)
+            RegKey.Close()
         Catch ex As Exception
         End Try
     End Sub
